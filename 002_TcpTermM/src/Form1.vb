@@ -912,7 +912,7 @@ CONNECT_NG:
                 Dim wymsg As String = Me.ComboBox_WriteText.Text
                 Dim pos As Integer = wymsg.IndexOf("/*")
                 If pos >= 0 Then
-                    wymsg = wymsg.Substring(0, pos - 1).Trim
+                    wymsg = wymsg.Substring(0, pos).Trim
                 End If
                 ' Only these ~XX escapes are translated, and any other ~ sequence is sent
                 ' literally. For example, "ABC~0D~0A" sends 41 42 43 0D 0A.
@@ -936,7 +936,7 @@ CONNECT_NG:
                 Dim wymsg As String = Me.ComboBox_WriteBinary.Text.Trim
                 Dim pos As Integer = wymsg.IndexOf("/*")
                 If pos >= 0 Then
-                    wymsg = wymsg.Substring(0, pos - 1).Trim
+                    wymsg = wymsg.Substring(0, pos).Trim
                 End If
                 ' Runs of the same whitespace character collapse to one space, then spaces become
                 ' commas. So "41  42,43" yields the tokens 41, 42 and 43.

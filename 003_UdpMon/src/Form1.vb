@@ -488,14 +488,17 @@ Public Class Form1
 
         Try
             ' Available is polled so that Receive is only called when data is queued. Otherwise
-            ' Receive would block the UI thread.
-            If master_udp.Available = 0 Then
+            ' Receive would block the UI thread. A master's later datagrams queue on the reply
+            ' socket connected to it, so they are taken from there.
+            Dim rcvudp As UdpClient = master_udp
+            If master_trx_udp IsNot Nothing AndAlso master_trx_udp.Available > 0 Then rcvudp = master_trx_udp
+            If rcvudp.Available = 0 Then
                 ReadFromMaster = 2
                 Exit Function
             End If
 
             Dim remoteEP As IPEndPoint = Nothing
-            Dim rcvdata As Byte() = master_udp.Receive(remoteEP)
+            Dim rcvdata As Byte() = rcvudp.Receive(remoteEP)
 
             If _remoteEP IsNot Nothing Then
                 ' Only the port is compared. A datagram from a different address with the same
