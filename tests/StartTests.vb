@@ -40,6 +40,7 @@ Public Class StartTests
                                               ByVal nextStart As Func(Of Form), ByVal fields As String(), ByVal histories As String())
         Dim ruler As String = Nothing
         Dim onScreen As New List(Of String)
+        settings.Reset()
         Try
             RunProgram(app, Sub(form)
                                 ruler = form.Controls.Find("Label1", True)(0).Text
