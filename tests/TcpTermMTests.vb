@@ -150,8 +150,7 @@ Public Class TcpTermMTests
         f.Button7.PerformClick()
         f.TextBox_ListenerIp.Text = ""
         f.Button2.PerformClick()
-        Dim addresses As IPAddress() = Dns.GetHostAddresses(Dns.GetHostName())
-        Assert.Equal(addresses(addresses.Length - 1).ToString, f.TextBox_ListenerIp.Text)
+        Assert.Equal(Dns.GetHostAddresses(Dns.GetHostName()).Last.ToString, f.TextBox_ListenerIp.Text)
     End Sub
 
 End Class

@@ -127,8 +127,7 @@ Public Class UdpTermMTests
         Assert.True(f.Panel1.Visible)
         f.TextBox_ListenerIp.Text = ""
         f.Button2.PerformClick()
-        Dim addresses As IPAddress() = Dns.GetHostAddresses(Dns.GetHostName())
-        Assert.Equal(addresses(addresses.Length - 1).ToString, f.TextBox_ListenerIp.Text)
+        Assert.Equal(Dns.GetHostAddresses(Dns.GetHostName()).Last.ToString, f.TextBox_ListenerIp.Text)
         ClickOn(f.Label14)
         Assert.False(f.Panel1.Visible)
     End Sub
