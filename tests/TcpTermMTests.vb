@@ -128,6 +128,11 @@ Public Class TcpTermMTests
         Assert.False(f.CheckBox2.Checked)
 
         Dim link As TcpClient = Connect()
+        f.ComboBox_TestLoopInterval.Text = "0"
+        f.CheckBox2.Checked = True
+        Assert.False(f.CheckBox2.Checked)
+        Assert.Contains("(Repeat)", f.RichTextBox_Msg.Text)
+
         f.ComboBox_WriteText.Text = "R"
         f.ComboBox_TestLoopInterval.Text = "50"
         f.CheckBox2.Checked = True

@@ -89,6 +89,7 @@ Public Class UdpMonTests
         f.CheckBox_Ascii.Checked = True
         f.CheckBox1.Checked = False
         f.ComboBox_SendToSlaveDelay.Text = "300"
+        f.ComboBox_Timer1Interval.Text = "0"
         Connect()
         Dim sent As DateTime = Now
         Assert.Equal("68 69", Request("hi"))
@@ -116,6 +117,17 @@ Public Class UdpMonTests
         Assert.Equal("41 42", ReceiveFrom(master, toMaster))
         Assert.Equal(listenPort, toMaster.Port)
 
+        f.ComboBox_WriteToSlave.Text = "43 4G"
+        f.Button_WriteToSlave.PerformClick()
+        f.ComboBox_WriteToMaster.Text = "41 100"
+        f.Button_WriteToMaster.PerformClick()
+        Assert.Null(ReceiveFrom(slave, toSlave, 300))
+        Assert.Null(ReceiveFrom(master, toMaster, 300))
+        Assert.Contains("(WriteToSlave)", f.RichTextBox_Msg.Text)
+        Assert.Contains("(WriteToMaster)", f.RichTextBox_Msg.Text)
+
+        f.ComboBox_WriteToSlave.Text = "43 44"
+        f.ComboBox_WriteToMaster.Text = "41,42"
         f.Button1.PerformClick()
         f.Button_WriteToSlave.PerformClick()
         f.Button_WriteToMaster.PerformClick()

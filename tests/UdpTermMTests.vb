@@ -101,6 +101,11 @@ Public Class UdpTermMTests
         Assert.False(f.CheckBox2.Checked)
 
         Connect()
+        f.ComboBox_TestLoopInterval.Text = "0"
+        f.CheckBox2.Checked = True
+        Assert.False(f.CheckBox2.Checked)
+        Assert.Contains("(Repeat)", f.RichTextBox_Msg.Text)
+
         f.RadioButton_Binary.Checked = True
         f.ComboBox_WriteBinary.Text = "41 42"
         f.ComboBox_TestLoopInterval.Text = "50"

@@ -378,6 +378,7 @@ Public Class Form1
                 status = ConnectToSlave(0)
                 If status <> 1 Then
                     SocketClose()
+                    Button1.Text = "Connect"
                     Exit Sub
                 End If
 
@@ -876,7 +877,7 @@ Public Class Form1
                 rgex = New System.Text.RegularExpressions.Regex("(\s)\1{1,}")
                 wrkstr = rgex.Replace(wrkstr, " ")
 
-                wrkstr = wrkstr.Replace(" ", ",")
+                wrkstr = wrkstr.Replace(", ", ",").Replace(" ", ",")
                 wk = wrkstr.Split(","c)
                 ReDim wrkdata(wk.Length - 1)
                 For cnt = 0 To wk.Count - 1
@@ -1108,7 +1109,7 @@ Public Class Form1
         End Try
 
         If Button1.Text <> "Connect" Then
-            If IsNumeric(ComboBox_Timer1Interval.Text) Then _
+            If IsNumeric(ComboBox_Timer1Interval.Text) AndAlso CInt(ComboBox_Timer1Interval.Text) > 0 Then _
                 Timer1.Interval = ComboBox_Timer1Interval.Text
             Timer1.Enabled = RunAble
         End If
@@ -1253,8 +1254,13 @@ Public Class Form1
     Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2.CheckedChanged
 
         If CheckBox2.Checked = True And ComboBox_WriteText.BackColor = Color.White Then
-            Timer2.Interval = ComboBox_TestLoopInterval.Text
-            Timer2.Enabled = True
+            Try
+                Timer2.Interval = ComboBox_TestLoopInterval.Text
+                Timer2.Enabled = True
+            Catch ex As Exception
+                MsgDisp(ex.Message & "(Repeat)")
+                CheckBox2.Checked = False
+            End Try
         Else
             CheckBox2.Checked = False
         End If
@@ -1282,7 +1288,7 @@ Public Class Form1
 
         cnt = cnt + 1
 
-        If IsNumeric(ComboBox_TestLoopInterval.Text) Then
+        If IsNumeric(ComboBox_TestLoopInterval.Text) AndAlso CInt(ComboBox_TestLoopInterval.Text) > 0 Then
             Timer2.Interval = ComboBox_TestLoopInterval.Text
         End If
         Timer2.Enabled = CheckBox2.Checked

@@ -99,11 +99,11 @@ Public Class Form1
     ''' </summary>
     Public Sub ConnectionReturned(ByVal ar As IAsyncResult)
         Try 'make sure weʼre still trying to connect
-            If UserTimeoutTime.Enabled Then 'if we have a null socket, create a new one
-                ' Elapsed may have set clientSocket to Nothing in the meantime, and a new client
-                ' keeps the retry call from throwing.
+            If UserTimeoutTime.Enabled Then 'if we have a null socket, the attempt has timed out
+                ' Elapsed may have set clientSocket to Nothing in the meantime. A new client stored
+                ' here would pass for a connected one in ConnectToSlave, so none is made.
                 If clientSocket Is Nothing Then
-                    clientSocket = New TcpClient()
+                    Exit Sub
                 End If
                 'if the connection went through, stop the timer
                 If clientSocket.Connected Then
@@ -694,6 +694,7 @@ CONNECT_NG:
             Return 0
         Catch ex As Exception
             MsgDisp(ex.Message + "(ConnectToSlave)")
+            Call Disconnect()
             Return 0
         End Try
     End Function
@@ -942,7 +943,7 @@ CONNECT_NG:
                 ' commas. So "41  42,43" yields the tokens 41, 42 and 43.
                 Dim r As New System.Text.RegularExpressions.Regex("(\s)\1{1,}")
                 wymsg = r.Replace(wymsg, " ")
-                wymsg = wymsg.Replace(" ", ",")
+                wymsg = wymsg.Replace(", ", ",").Replace(" ", ",")
                 msgs = wymsg.Split(New [Char]() {","C})
                 Dim bytesWriteToClients(msgs.Length - 1) As Byte
 
@@ -1160,11 +1161,11 @@ CONNECT_NG:
         Catch ex As Exception
 
         End Try
-        ' The timer is rescheduled only while connected, and a non-numeric interval keeps the
-        ' previous value.
+        ' The timer is rescheduled only while connected, and a non-numeric interval or one below 1
+        ' keeps the previous value.
         If Me.Button1.Text <> "Connect" Then
 
-            If IsNumeric(Me.ComboBox_Timer1Interval.Text) = True Then
+            If IsNumeric(Me.ComboBox_Timer1Interval.Text) = True AndAlso CInt(Me.ComboBox_Timer1Interval.Text) > 0 Then
                 Timer1.Interval = CInt(Me.ComboBox_Timer1Interval.Text)
             End If
             ' Stays off after Disconnect because RunAble is then False.
@@ -1228,6 +1229,11 @@ CONNECT_NG:
     ''' </summary>
     Private Sub MsgDisp(ByVal msgstr As String)
         Try
+            ' ConnectionReturned runs on a thread-pool thread, and the pane is written on the UI thread.
+            If Me.InvokeRequired Then
+                Me.BeginInvoke(New Action(Of String)(AddressOf MsgDisp), msgstr)
+                Exit Sub
+            End If
 
             RichTextBox_Msg.AppendText(msgstr + vbCr)
             Me.RichTextBox_Msg.ScrollToCaret()
@@ -1288,12 +1294,18 @@ CONNECT_NG:
     End Sub
     ''' <summary>
     ''' Repeat starts only while the link is marked up. Otherwise the box unchecks itself, which
-    ''' raises this handler again and ends in the same branch.
+    ''' raises this handler again and ends in the same branch. So does an interval that Timer2
+    ''' refuses, such as 0, after its error is shown.
     ''' </summary>
     Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2.CheckedChanged
         If Me.CheckBox2.Checked = True And Me.ComboBox_WriteText.BackColor = Color.White Then
-            Me.Timer2.Interval = CInt(Me.ComboBox_TestLoopInterval.Text)
-            Me.Timer2.Enabled = True
+            Try
+                Me.Timer2.Interval = CInt(Me.ComboBox_TestLoopInterval.Text)
+                Me.Timer2.Enabled = True
+            Catch ex As Exception
+                MsgDisp(ex.Message + "(Repeat)")
+                Me.CheckBox2.Checked = False
+            End Try
         Else
             ' Timer2 is not stopped here. Timer2_Tick stops itself because it re-enables only
             ' while CheckBox2 is checked.
@@ -1314,7 +1326,7 @@ CONNECT_NG:
         Application.DoEvents()
         WriteToSlave(hex)
         jobtp = jobtp + 1
-        If IsNumeric(Me.ComboBox_TestLoopInterval.Text) = True Then
+        If IsNumeric(Me.ComboBox_TestLoopInterval.Text) = True AndAlso CInt(Me.ComboBox_TestLoopInterval.Text) > 0 Then
             Me.Timer2.Interval = CInt(Me.ComboBox_TestLoopInterval.Text)
         End If
         Me.Timer2.Enabled = Me.CheckBox2.Checked

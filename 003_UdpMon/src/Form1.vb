@@ -501,9 +501,9 @@ Public Class Form1
             Dim rcvdata As Byte() = rcvudp.Receive(remoteEP)
 
             If _remoteEP IsNot Nothing Then
-                ' Only the port is compared. A datagram from a different address with the same
-                ' port keeps the existing reply socket.
-                If _remoteEP.Port <> remoteEP.Port Then
+                ' Address and port are compared, so a datagram from another master gets a new
+                ' reply socket.
+                If Not _remoteEP.Equals(remoteEP) Then
                     If master_trx_udp IsNot Nothing Then master_trx_udp.Close()
                     master_trx_udp = Nothing
                 End If
@@ -871,9 +871,9 @@ Public Class Form1
         Finally
         End Try
         If Button1.Text <> "Connect" Then
-            ' The scan interval is read on every pass, and non-numeric text keeps the previous
-            ' interval. Connect starts it at 1 ms.
-            If IsNumeric(ComboBox_Timer1Interval.Text) Then Timer1.Interval = CInt(ComboBox_Timer1Interval.Text)
+            ' The scan interval is read on every pass, and non-numeric text or a value below 1 keeps
+            ' the previous interval. Connect starts it at 1 ms.
+            If IsNumeric(ComboBox_Timer1Interval.Text) AndAlso CInt(ComboBox_Timer1Interval.Text) > 0 Then Timer1.Interval = CInt(ComboBox_Timer1Interval.Text)
             Timer1.Enabled = RunAble
         End If
     End Sub
@@ -1074,20 +1074,26 @@ Public Class Form1
         ' space. Spaces then become commas, so commas also work as separators.
         Dim r As New Regex("(\s)\1{1,}")
         data = r.Replace(data, " ")
-        data = data.Replace(" ", ",")
+        data = data.Replace(", ", ",").Replace(" ", ",")
 
         swdata = data.Split(",")
 
         Dim I As Integer
 
-        ReDim hexa(swdata.Length - 1)
-        ' Each token is read as hex through CByte("&H" + token). An empty token, non-hex text or a
-        ' value above FF raises an exception, and nothing is sent.
-        For I = 0 To swdata.Count - 1
-            hexa(I) = CByte("&H" + swdata(I).Trim)
-        Next
+        Try
+            ReDim hexa(swdata.Length - 1)
+            ' Each token is read as hex through CByte("&H" + token). An empty token, non-hex text
+            ' or a value above FF raises an exception, which shows in the message pane, and nothing
+            ' is sent.
+            For I = 0 To swdata.Count - 1
+                hexa(I) = CByte("&H" + swdata(I).Trim)
+            Next
 
-        master_trx_udp.Send(hexa, hexa.GetLength(0))
+            master_trx_udp.Send(hexa, hexa.GetLength(0))
+        Catch ex As Exception
+            MsgDisp(ex.Message + "(WriteToMaster)")
+            Exit Sub
+        End Try
         Dim writedata As String = ComboBox_WriteToMaster.Text
         ' Remove followed by Insert moves the text to the top without duplicates, so the most
         ' recent entries fill the ten saved slots.
@@ -1114,18 +1120,23 @@ Public Class Form1
         End If
         Dim r As New Regex("(\s)\1{1,}")
         data = r.Replace(data, " ")
-        data = data.Replace(" ", ",")
+        data = data.Replace(", ", ",").Replace(" ", ",")
 
         swdata = data.Split(",")
 
         Dim I As Integer
 
-        ReDim hexa(swdata.Length - 1)
-        For I = 0 To swdata.Count - 1
-            hexa(I) = CByte("&H" + swdata(I).Trim)
-        Next
+        Try
+            ReDim hexa(swdata.Length - 1)
+            For I = 0 To swdata.Count - 1
+                hexa(I) = CByte("&H" + swdata(I).Trim)
+            Next
 
-        slave_udp.Send(hexa, hexa.Length)
+            slave_udp.Send(hexa, hexa.Length)
+        Catch ex As Exception
+            MsgDisp(ex.Message + "(WriteToSlave)")
+            Exit Sub
+        End Try
         Dim writedata As String = ComboBox_WriteToSlave.Text
         ComboBox_WriteToSlave.Items.Remove(writedata)
         ComboBox_WriteToSlave.Items.Insert(0, writedata)
