@@ -125,16 +125,16 @@ Public Class Form1
     End Sub 'ConnectionReturned
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim str1 As String = ""
+        Dim numbering As String = ""
         Dim str As String
         ' Builds the column header "00 01 … 99 ". Each entry is three characters, matching the "X2
         ' " format of the hex dumps, so columns line up with bytes.
         For i As Integer = 0 To 99
-            str1 = str1 & i.ToString("00 ")
+            numbering = numbering & i.ToString("00 ")
         Next
-        Label1.Text = str1
-        Label3.Text = str1
-        Label15.Text = str1
+        Label1.Text = numbering
+        Label3.Text = numbering
+        Label15.Text = numbering
         Label_ClientReadLen.Text = ""
         Label_SlaveReadLen.Text = ""
 
@@ -515,19 +515,19 @@ SKIP1:
             listener.Start()
             MsgDisp("Listener Start " + CType(listener.LocalEndpoint, IPEndPoint).Address.ToString() + ":" & CType(listener.LocalEndpoint, IPEndPoint).Port)
             Application.DoEvents()
-            Dim tmoutsec As Double
+            Dim tmoutmsec As Double
             If tmout <> 0 Then
-                tmoutsec = CDbl(Me.TextBox_ReconnectSec.Text) * 1000
+                tmoutmsec = CDbl(Me.TextBox_ReconnectSec.Text) * 1000
             Else
-                tmoutsec = CDbl(Me.TextBox_ConnectClientTimeout.Text) * 1000
+                tmoutmsec = CDbl(Me.TextBox_ConnectClientTimeout.Text) * 1000
             End If
             ConnectCancel = False
-            Dim ii As Integer = 0
-            Dim dt As DateTime = Now().AddMilliseconds(tmoutsec)
+            Dim prvsec As Integer = 0
+            Dim timeend As DateTime = Now().AddMilliseconds(tmoutmsec)
             Dim ts As TimeSpan
             Do Until Me.listener.Pending() = True
                 Application.DoEvents()
-                If Now > dt Then
+                If Now > timeend Then
                     MsgDisp("Masterと接続できませんでした Timeout")
                     Call Disconnect()
                     Return 0
@@ -539,13 +539,13 @@ SKIP1:
                 If FormClose = True Then
                     Return 0
                 End If
-                ts = dt - Now
+                ts = timeend - Now
                 ' The countdown prints only on even remaining seconds, once per value. With 7.4 s
                 ' left it prints nothing, and with 6.x s left it prints "0m6s to Timeout".
                 If (ts.Seconds Mod 2) = 0 Then
-                    If ts.Seconds <> ii Then
+                    If ts.Seconds <> prvsec Then
                         MsgDisp(ts.Minutes & "m" & ts.Seconds & "s to Timeout")
-                        ii = ts.Seconds
+                        prvsec = ts.Seconds
                     End If
                 End If
             Loop
@@ -572,33 +572,33 @@ SKIP1:
         Try
             If tmout <> 0 Then
                 ' Both branches give each connect attempt one second, and the overall limit is the
-                ' deadline dt below.
+                ' deadline timeend below.
                 UserTimeoutTime.Interval = 1000
             Else
                 UserTimeoutTime.Interval = 1000
             End If
             Dim addrslave As String = Me.TextBox_SlaveIp.Text
-            Dim ttt As String = Me.TextBox_SlavePort.Text
+            Dim portslave As String = Me.TextBox_SlavePort.Text
             ' A "host:port" entry in the IP box overrides the port box, and telnet mode overrides
             ' both with the telnet port.
             Dim pos As Integer = addrslave.IndexOf(":")
             If pos >= 0 Then
-                ttt = addrslave.Substring(pos + 1).Trim
+                portslave = addrslave.Substring(pos + 1).Trim
                 addrslave = addrslave.Substring(0, pos).Trim
             End If
             If Me.CheckBox_Telnet.Checked = True Then
-                ttt = Me.TextBox_TelnetPort.Text
+                portslave = Me.TextBox_TelnetPort.Text
             End If
             clntSockParams.addrs = addrslave
-            clntSockParams.prt = CInt(ttt)
+            clntSockParams.prt = CInt(portslave)
             ConnectCancel = False
-            Dim ii As Integer = 0
+            Dim prvsec As Integer = 0
             ' A nonzero argument uses the reconnect window and 0 uses the slave connect timeout.
             ' For example, ReconnectSec "120" puts the deadline 120000 ms ahead. After this, tmout
             ' serves only as the cancel flag for the loop.
-            Dim dt As DateTime = Now().AddMilliseconds(CDbl(Me.TextBox_ReconnectSec.Text) * 1000)
+            Dim timeend As DateTime = Now().AddMilliseconds(CDbl(Me.TextBox_ReconnectSec.Text) * 1000)
             If tmout = 0 Then
-                dt = Now().AddMilliseconds(CDbl(Me.TextBox_ConnectSlaveTimeout.Text) * 1000)
+                timeend = Now().AddMilliseconds(CDbl(Me.TextBox_ConnectSlaveTimeout.Text) * 1000)
                 tmout = 1
             End If
             MsgDisp(" wait..")
@@ -622,7 +622,7 @@ SKIP1:
                 'first, start the timer
                 UserTimeoutTime.Start()
                 'now start the asynchronous connect
-                clientSocket.BeginConnect(addrslave, CInt(ttt), New AsyncCallback(AddressOf ConnectionReturned), clntSockParams)
+                clientSocket.BeginConnect(addrslave, CInt(portslave), New AsyncCallback(AddressOf ConnectionReturned), clntSockParams)
                 'wonʼt exit while loop until UserTimeoutTime has fired the event to disable the counter
                 While UserTimeoutTime.Enabled = True
                     ' Enabled turns False either in UserTimeoutTime_Elapsed (timeout) or in
@@ -641,7 +641,7 @@ SKIP1:
                 Thread.Sleep(500)
                 ' tmout can only be 0 here after a cancel, because the first-connect case set it
                 ' to 1 above.
-                If (tmout = 0) Or (Now > dt) Then Exit Do
+                If (tmout = 0) Or (Now > timeend) Then Exit Do
                 ' The timeout handler sets clientSocket to Nothing, so a socket still present here
                 ' is a connected one.
                 If clientSocket Is Nothing = False Then Exit Do
@@ -650,14 +650,14 @@ SKIP1:
                 End If
                 ' Rewrites the countdown at the end of RichTextBox_Msg in place instead of adding
                 ' a line for every attempt.
-                ts = dt - Now
-                If (ts.Seconds <> ii) Then
+                ts = timeend - Now
+                If (ts.Seconds <> prvsec) Then
                     RichTextBox_Msg.SelectionStart = RichTextBox_Msg.TextLength
-                    Dim sp As Integer = RichTextBox_Msg.GetLineFromCharIndex(RichTextBox_Msg.SelectionStart) - 1
-                    Dim s2 As Integer = RichTextBox_Msg.GetFirstCharIndexFromLine(sp)
-                    RichTextBox_Msg.Text = RichTextBox_Msg.Text.Remove(s2 + 1, RichTextBox_Msg.Text.Length - s2 - 1)
+                    Dim prevline As Integer = RichTextBox_Msg.GetLineFromCharIndex(RichTextBox_Msg.SelectionStart) - 1
+                    Dim linestart As Integer = RichTextBox_Msg.GetFirstCharIndexFromLine(prevline)
+                    RichTextBox_Msg.Text = RichTextBox_Msg.Text.Remove(linestart + 1, RichTextBox_Msg.Text.Length - linestart - 1)
                     RichTextBox_Msg.AppendText(" " & ts.Minutes & "m" + ts.Seconds.ToString("00") + "s to Timeout" + vbCr)
-                    ii = ts.Seconds
+                    prvsec = ts.Seconds
                 End If
             Loop
             ' A cancel is reported even if the last attempt connected.
@@ -769,21 +769,21 @@ CONNECT_NG:
             Me.BytesFromTP = readBytes
             If Me.CheckBox1.Checked = True Then
                 Label_ClientReadLen.Text = readBytes.Length
-                Dim kk As Integer = 0
-                Dim jj As String = ""
+                Dim cnt As Integer = 0
+                Dim dispstr As String = ""
                 For Each b In BytesFromTP
                     ' Hex dumps break every 50 bytes, and each line starts with the 6-digit
                     ' JobCount. For example, 120 bytes give lines of 50, 50 and 20.
-                    If kk Mod 50 = 0 Then
-                        If kk <> 0 Then
-                            jj = jj + vbCrLf
+                    If cnt Mod 50 = 0 Then
+                        If cnt <> 0 Then
+                            dispstr = dispstr + vbCrLf
                         End If
-                        jj = jj + String.Format("{0:D6}: ", JobCount)
+                        dispstr = dispstr + String.Format("{0:D6}: ", JobCount)
                     End If
-                    jj = jj + b.ToString("X2") + " "
-                    kk = kk + 1
+                    dispstr = dispstr + b.ToString("X2") + " "
+                    cnt = cnt + 1
                 Next
-                RichTextBox1.AppendText(jj + vbCrLf)
+                RichTextBox1.AppendText(dispstr + vbCrLf)
                 RichTextBox1.ScrollToCaret()
             End If
             Return 1
@@ -827,19 +827,19 @@ CONNECT_NG:
                 Me.RichTextBox_Msg.ScrollToCaret()
             End If
             If Me.CheckBox1.Checked = True Then
-                Dim kk As Integer = 0
-                Dim jj As String = ""
+                Dim cnt As Integer = 0
+                Dim dispstr As String = ""
                 For Each b In BytesFromMPC
-                    If kk Mod 50 = 0 Then
-                        If kk <> 0 Then
-                            jj = jj + vbCrLf
+                    If cnt Mod 50 = 0 Then
+                        If cnt <> 0 Then
+                            dispstr = dispstr + vbCrLf
                         End If
-                        jj = jj + String.Format("{0:D6}: ", JobCount)
+                        dispstr = dispstr + String.Format("{0:D6}: ", JobCount)
                     End If
-                    jj = jj + b.ToString("X2") + " "
-                    kk = kk + 1
+                    dispstr = dispstr + b.ToString("X2") + " "
+                    cnt = cnt + 1
                 Next
-                RichTextBox2.AppendText(jj + vbCrLf)
+                RichTextBox2.AppendText(dispstr + vbCrLf)
                 RichTextBox2.ScrollToCaret()
             End If
             ns.Write(BytesFromMPC, 0, Me.BytesFromMPC.GetLength(0))
@@ -856,14 +856,14 @@ CONNECT_NG:
     Private Function WriteToClient_test() As Integer
         ' Static, so the count survives between calls. Starting at 65520, the 16th call sends
         ' 65536, the first value whose third byte is nonzero.
-        Static Job As Integer = 65520
+        Static count As Integer = 65520
         Try
             ' And 255 keeps each element within 0 to 255, so the Byte conversion cannot overflow.
-            Dim b0 As Byte() = {Job And 255, Job And 255, Job And 255, (Job >> 8) And 255, 0, 0, _
-                  Job And 255, (Job >> 8) And 255, (Job >> 16) And 255, (Job >> 24) And 255, 0, 0, 0, 0}
-            Job = Job + 1
-            ' An upper bound of b0.Length + 10 gives b0.Length + 11 elements, here 14 + 11 = 25.
-            Dim bytesWriteToClients(b0.Length + 10) As Byte
+            Dim payload As Byte() = {count And 255, count And 255, count And 255, (count >> 8) And 255, 0, 0, _
+                  count And 255, (count >> 8) And 255, (count >> 16) And 255, (count >> 24) And 255, 0, 0, 0, 0}
+            count = count + 1
+            ' An upper bound of payload.Length + 10 gives payload.Length + 11 elements, here 14 + 11 = 25.
+            Dim bytesWriteToClients(payload.Length + 10) As Byte
             bytesWriteToClients(0) = &HD0
             bytesWriteToClients(1) = &H0
             bytesWriteToClients(2) = 0
@@ -872,22 +872,22 @@ CONNECT_NG:
             bytesWriteToClients(5) = &H3
             bytesWriteToClients(6) = &H0
             ' 2 + 14 = 16.
-            bytesWriteToClients(7) = 2 + b0.Length
+            bytesWriteToClients(7) = 2 + payload.Length
             bytesWriteToClients(8) = 0
             bytesWriteToClients(9) = 0
             bytesWriteToClients(10) = 0
-            Array.Copy(b0, 0, bytesWriteToClients, 11, b0.Length)
+            Array.Copy(payload, 0, bytesWriteToClients, 11, payload.Length)
             If Me.CheckBox1.Checked = True Then
-                Dim kk As Integer = 0
-                Dim jj As String = String.Format("{0:D6}: ", JobCount)
+                Dim cnt As Integer = 0
+                Dim dispstr As String = String.Format("{0:D6}: ", JobCount)
                 For Each b In bytesWriteToClients
-                    jj = jj + b.ToString("X2") + " "
-                    kk = kk + 1
-                    If kk Mod 50 = 0 Then
-                        jj = jj + vbCr + String.Format("{0:D6}: ", JobCount)
+                    dispstr = dispstr + b.ToString("X2") + " "
+                    cnt = cnt + 1
+                    If cnt Mod 50 = 0 Then
+                        dispstr = dispstr + vbCr + String.Format("{0:D6}: ", JobCount)
                     End If
                 Next
-                RichTextBox2.AppendText(jj + vbCrLf)
+                RichTextBox2.AppendText(dispstr + vbCrLf)
                 RichTextBox2.ScrollToCaret()
             End If
             ns.Write(bytesWriteToClients, 0, bytesWriteToClients.GetLength(0))
@@ -908,73 +908,73 @@ CONNECT_NG:
             If Me.ComboBox_WriteText.BackColor <> Color.White Then
                 Return 0
             End If
-            Dim b0() As Byte
+            Dim wrkdata() As Byte
             If md = 0 Then
-                Dim wymsg As String = Me.ComboBox_WriteText.Text
-                Dim pos As Integer = wymsg.IndexOf("/*")
+                Dim wrkstr As String = Me.ComboBox_WriteText.Text
+                Dim pos As Integer = wrkstr.IndexOf("/*")
                 If pos >= 0 Then
-                    wymsg = wymsg.Substring(0, pos).Trim
+                    wrkstr = wrkstr.Substring(0, pos).Trim
                 End If
                 ' Only these ~XX escapes are translated, and any other ~ sequence is sent
                 ' literally. For example, "ABC~0D~0A" sends 41 42 43 0D 0A.
-                wymsg = wymsg.Replace("~0D", vbCr)
-                wymsg = wymsg.Replace("~0d", vbCr)
-                wymsg = wymsg.Replace("~0A", vbLf)
-                wymsg = wymsg.Replace("~0a", vbLf)
-                wymsg = wymsg.Replace("~01", ChrW(1))
-                wymsg = wymsg.Replace("~02", ChrW(2))
-                wymsg = wymsg.Replace("~03", ChrW(3))
-                wymsg = wymsg.Replace("~06", ChrW(6))
-                wymsg = wymsg.Replace("~15", ChrW(21))
-                wymsg = wymsg.Replace("~1B", ChrW(27))
-                wymsg = wymsg.Replace("~1b", ChrW(27))
+                wrkstr = wrkstr.Replace("~0D", vbCr)
+                wrkstr = wrkstr.Replace("~0d", vbCr)
+                wrkstr = wrkstr.Replace("~0A", vbLf)
+                wrkstr = wrkstr.Replace("~0a", vbLf)
+                wrkstr = wrkstr.Replace("~01", ChrW(1))
+                wrkstr = wrkstr.Replace("~02", ChrW(2))
+                wrkstr = wrkstr.Replace("~03", ChrW(3))
+                wrkstr = wrkstr.Replace("~06", ChrW(6))
+                wrkstr = wrkstr.Replace("~15", ChrW(21))
+                wrkstr = wrkstr.Replace("~1B", ChrW(27))
+                wrkstr = wrkstr.Replace("~1b", ChrW(27))
                 Dim enc As Encoding = System.Text.Encoding.UTF8
                 Dim byteDataArray As Byte()
-                byteDataArray = enc.GetBytes(wymsg)
-                b0 = byteDataArray
+                byteDataArray = enc.GetBytes(wrkstr)
+                wrkdata = byteDataArray
             Else
                 Dim msgs As String()
-                Dim wymsg As String = Me.ComboBox_WriteBinary.Text.Trim
-                Dim pos As Integer = wymsg.IndexOf("/*")
+                Dim wrkstr As String = Me.ComboBox_WriteBinary.Text.Trim
+                Dim pos As Integer = wrkstr.IndexOf("/*")
                 If pos >= 0 Then
-                    wymsg = wymsg.Substring(0, pos).Trim
+                    wrkstr = wrkstr.Substring(0, pos).Trim
                 End If
                 ' Runs of the same whitespace character collapse to one space, then spaces become
                 ' commas. So "41  42,43" yields the tokens 41, 42 and 43.
                 Dim r As New System.Text.RegularExpressions.Regex("(\s)\1{1,}")
-                wymsg = r.Replace(wymsg, " ")
-                wymsg = wymsg.Replace(", ", ",").Replace(" ", ",")
-                msgs = wymsg.Split(New [Char]() {","C})
-                Dim bytesWriteToClients(msgs.Length - 1) As Byte
+                wrkstr = r.Replace(wrkstr, " ")
+                wrkstr = wrkstr.Replace(", ", ",").Replace(" ", ",")
+                msgs = wrkstr.Split(New [Char]() {","C})
+                Dim hexdata(msgs.Length - 1) As Byte
 
                 For num As Integer = 0 To msgs.Count - 1
                     ' Each token is parsed as hex. A token above FF, an empty token or a non-hex
                     ' one throws, and the Catch returns 0.
-                    bytesWriteToClients(num) = CByte("&H" + msgs(num).Trim)
+                    hexdata(num) = CByte("&H" + msgs(num).Trim)
                 Next
-                b0 = bytesWriteToClients
+                wrkdata = hexdata
             End If
             If Me.CheckBox1.Checked = True Then
-                Dim kk As Integer = 0
-                Dim jj As String = ""
-                For Each b In b0
-                    If kk Mod 50 = 0 Then
-                        If kk <> 0 Then
-                            jj = jj + vbCrLf
+                Dim cnt As Integer = 0
+                Dim dispstr As String = ""
+                For Each b In wrkdata
+                    If cnt Mod 50 = 0 Then
+                        If cnt <> 0 Then
+                            dispstr = dispstr + vbCrLf
                         End If
                         ' Write dumps are numbered by WriteCount, not JobCount.
-                        jj = jj + String.Format("{0:D6}: ", WriteCount)
+                        dispstr = dispstr + String.Format("{0:D6}: ", WriteCount)
                     End If
-                    jj = jj + b.ToString("X2") + " "
-                    kk = kk + 1
+                    dispstr = dispstr + b.ToString("X2") + " "
+                    cnt = cnt + 1
                 Next
-                RichTextBox3.AppendText(jj + vbCrLf)
+                RichTextBox3.AppendText(dispstr + vbCrLf)
                 RichTextBox3.ScrollToCaret()
                 RichTextBox3.ScrollToCaret()
             End If
             ' This label shows the byte count just sent.
-            Me.Label_SlaveReadLen.Text = b0.Length
-            MpcStm.Write(b0, 0, b0.GetLength(0))
+            Me.Label_SlaveReadLen.Text = wrkdata.Length
+            MpcStm.Write(wrkdata, 0, wrkdata.GetLength(0))
             ' Only the first write after a connect or counter reset logs the endpoints.
             If WriteCount = 0 Then
                 RichTextBox_Msg.AppendText("Send    " + MpcSck.Client.LocalEndPoint.ToString() + "->" + MpcSck.Client.RemoteEndPoint.ToString() + vbCrLf)
@@ -1064,28 +1064,28 @@ CONNECT_NG:
 
             If Me.CheckBox1.Checked = True Then
                 Me.Label_ClientReadLen.Text = readBytes.Length
-                Dim rec As String = ""
-                Dim kk As Integer = 0
+                Dim dispstr As String = ""
+                Dim cnt As Integer = 0
                 For Each b In BytesFromMPC
-                    If kk Mod 50 = 0 Then
-                        If kk <> 0 Then
-                            rec = rec + vbCrLf
+                    If cnt Mod 50 = 0 Then
+                        If cnt <> 0 Then
+                            dispstr = dispstr + vbCrLf
                         End If
-                        rec = rec + String.Format("{0:D6}: ", ReadCount)
+                        dispstr = dispstr + String.Format("{0:D6}: ", ReadCount)
                     End If
-                    rec = rec + b.ToString("X2") + " "
-                    kk = kk + 1
+                    dispstr = dispstr + b.ToString("X2") + " "
+                    cnt = cnt + 1
                 Next
-                RichTextBox1.AppendText(rec + vbCrLf)
+                RichTextBox1.AppendText(dispstr + vbCrLf)
                 RichTextBox1.ScrollToCaret()
                 RichTextBox1.ScrollToCaret()
-                rec = String.Format("{0:D6}: ", ReadCount)
-                Dim aa As String
+                dispstr = String.Format("{0:D6}: ", ReadCount)
+                Dim sval As String
                 ' Encoding.Default is the system ANSI code page. NULs are removed and trailing
                 ' whitespace trimmed so each block shows as one entry.
-                aa = Encoding.Default.GetString(BytesFromMPC, 0, BytesFromMPC.Length)
-                aa = aa.Replace(vbNullChar, "")
-                RichTextBox2.AppendText(rec + aa.TrimEnd() + vbCrLf)
+                sval = Encoding.Default.GetString(BytesFromMPC, 0, BytesFromMPC.Length)
+                sval = sval.Replace(vbNullChar, "")
+                RichTextBox2.AppendText(dispstr + sval.TrimEnd() + vbCrLf)
                 RichTextBox2.ScrollToCaret()
                 RichTextBox2.ScrollToCaret()
             End If
@@ -1106,7 +1106,7 @@ CONNECT_NG:
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Try
             Timer1.Enabled = False
-            Dim dtt As DateTime = Now
+            Dim sttm As DateTime = Now
             Dim ret As Integer
 
             If RunAble = False Then
@@ -1155,7 +1155,7 @@ CONNECT_NG:
 
                 ' Ticks are 100 ns each, so dividing by 10000 gives milliseconds. For example,
                 ' 25000 ticks show "2msec".
-                Label5.Text = ((Now.Ticks - dtt.Ticks) \ 10000) & "msec"
+                Label5.Text = ((Now.Ticks - sttm.Ticks) \ 10000) & "msec"
             End If
 
         Catch ex As Exception
@@ -1173,52 +1173,52 @@ CONNECT_NG:
         End If
     End Sub
     Private Sub RichTextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox1.TextChanged
-        Dim Y As Integer = 50
+        Dim maxline As Integer = 50
 
-        If Me.RichTextBox1.Lines.Length > Y Then
+        If Me.RichTextBox1.Lines.Length > maxline Then
 
-            RichTextBox1.Select(0, RichTextBox1.GetFirstCharIndexFromLine(Me.RichTextBox1.Lines.Length - Y))
+            RichTextBox1.Select(0, RichTextBox1.GetFirstCharIndexFromLine(Me.RichTextBox1.Lines.Length - maxline))
             RichTextBox1.SelectedText = ""
             RichTextBox1.SelectionStart = RichTextBox1.TextLength
         End If
 
     End Sub
     Private Sub RichTextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox2.TextChanged
-        Dim Y As Integer = 50
+        Dim maxline As Integer = 50
 
-        If Me.RichTextBox2.Lines.Length > Y Then
+        If Me.RichTextBox2.Lines.Length > maxline Then
 
-            RichTextBox2.Select(0, RichTextBox2.GetFirstCharIndexFromLine(Me.RichTextBox2.Lines.Length - Y))
+            RichTextBox2.Select(0, RichTextBox2.GetFirstCharIndexFromLine(Me.RichTextBox2.Lines.Length - maxline))
             RichTextBox2.SelectedText = ""
             RichTextBox2.SelectionStart = RichTextBox2.TextLength
         End If
     End Sub
     Private Sub RichTextBox3_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox3.TextChanged
-        Dim Y As Integer = 50
+        Dim maxline As Integer = 50
 
-        If Me.RichTextBox3.Lines.Length > Y Then
+        If Me.RichTextBox3.Lines.Length > maxline Then
 
-            RichTextBox3.Select(0, RichTextBox3.GetFirstCharIndexFromLine(Me.RichTextBox3.Lines.Length - Y))
+            RichTextBox3.Select(0, RichTextBox3.GetFirstCharIndexFromLine(Me.RichTextBox3.Lines.Length - maxline))
             RichTextBox3.SelectedText = ""
             RichTextBox3.SelectionStart = RichTextBox3.TextLength
         End If
     End Sub
     Private Sub RichTextBox4_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox4.TextChanged
-        Dim Y As Integer = 50
+        Dim maxline As Integer = 50
 
-        If Me.RichTextBox4.Lines.Length > Y Then
+        If Me.RichTextBox4.Lines.Length > maxline Then
 
-            RichTextBox4.Select(0, RichTextBox4.GetFirstCharIndexFromLine(Me.RichTextBox4.Lines.Length - Y))
+            RichTextBox4.Select(0, RichTextBox4.GetFirstCharIndexFromLine(Me.RichTextBox4.Lines.Length - maxline))
             RichTextBox4.SelectedText = ""
             RichTextBox4.SelectionStart = RichTextBox4.TextLength
         End If
     End Sub
     Private Sub RichTextBox_Msg_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox_Msg.TextChanged
-        Dim Y As Integer = 50
+        Dim maxline As Integer = 50
 
-        If Me.RichTextBox_Msg.Lines.Length > Y Then
+        If Me.RichTextBox_Msg.Lines.Length > maxline Then
 
-            RichTextBox_Msg.Select(0, RichTextBox_Msg.GetFirstCharIndexFromLine(Me.RichTextBox_Msg.Lines.Length - Y))
+            RichTextBox_Msg.Select(0, RichTextBox_Msg.GetFirstCharIndexFromLine(Me.RichTextBox_Msg.Lines.Length - maxline))
             RichTextBox_Msg.SelectedText = ""
             RichTextBox_Msg.SelectionStart = RichTextBox_Msg.TextLength
         End If
@@ -1314,7 +1314,7 @@ CONNECT_NG:
     End Sub
 
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
-        Static jobtp As Integer = 0
+        Static cnt As Integer = 0
         Dim hex As Integer = 0
         ' Disabled during the send so DoEvents cannot re-enter this handler.
         Me.Timer2.Enabled = 0
@@ -1325,13 +1325,13 @@ CONNECT_NG:
         End If
         Application.DoEvents()
         WriteToSlave(hex)
-        jobtp = jobtp + 1
+        cnt = cnt + 1
         If IsNumeric(Me.ComboBox_TestLoopInterval.Text) = True AndAlso CInt(Me.ComboBox_TestLoopInterval.Text) > 0 Then
             Me.Timer2.Interval = CInt(Me.ComboBox_TestLoopInterval.Text)
         End If
         Me.Timer2.Enabled = Me.CheckBox2.Checked
         If Me.CheckBox2.Checked = False Then
-            jobtp = 0
+            cnt = 0
         End If
     End Sub
 
