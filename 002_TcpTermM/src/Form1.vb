@@ -277,7 +277,7 @@ Public Class Form1
         AddHandler UserTimeoutTime.Elapsed, AddressOf UserTimeoutTime_Elapsed
         ' Word break procedure for RichTextBox2
         callback = Function(lpch As IntPtr, ichCurrent As Integer, cch As Integer, code As Integer) As Integer
-                       Return IIf(code = WB_ISDELIMITER, 0, ichCurrent)
+                       Return If(code = WB_ISDELIMITER, 0, ichCurrent)
                    End Function
         ' The word break procedure reports no character as a delimiter and every position as a
         ' break, so RichTextBox2 wraps at any character rather than only at spaces. The delegate
@@ -929,9 +929,7 @@ CONNECT_NG:
                 wrkstr = wrkstr.Replace("~1B", ChrW(27))
                 wrkstr = wrkstr.Replace("~1b", ChrW(27))
                 Dim enc As Encoding = System.Text.Encoding.UTF8
-                Dim byteDataArray As Byte()
-                byteDataArray = enc.GetBytes(wrkstr)
-                wrkdata = byteDataArray
+                wrkdata = enc.GetBytes(wrkstr)
             Else
                 Dim msgs As String()
                 Dim wrkstr As String = Me.ComboBox_WriteBinary.Text.Trim
@@ -1125,8 +1123,7 @@ CONNECT_NG:
                 ' slave connect timeout.
                 ret = ConnectToSlave(1)
                 If ret = 1 Then
-                    ' RunAble is Boolean, so 1 converts to True.
-                    RunAble = 1
+                    RunAble = True
                 Else
                     MessageBox.Show("Slaveと接続できませんでした", Application.ProductName)
                 End If
@@ -1137,7 +1134,7 @@ CONNECT_NG:
                 MsgDisp("Slaveと再接続...")
                 ret = ConnectToSlave(0)
                 If ret = 1 Then
-                    RunAble = 1
+                    RunAble = True
                 Else
                     MessageBox.Show("Slaveと接続できませんでした", Application.ProductName)
                 End If
@@ -1317,7 +1314,7 @@ CONNECT_NG:
         Static cnt As Integer = 0
         Dim hex As Integer = 0
         ' Disabled during the send so DoEvents cannot re-enter this handler.
-        Me.Timer2.Enabled = 0
+        Me.Timer2.Enabled = False
         If Me.RadioButton_ASCII.Checked = True Then
             hex = 0
         Else
