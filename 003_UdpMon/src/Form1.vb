@@ -31,7 +31,7 @@ Public Class Form1
     ''' <summary>
     ''' Largest idle time seen, in ms. Button6 sets it back to 0.
     ''' </summary>
-    Private oldidltime As Integer = 0
+    Private maxidltime As Integer = 0
     Private WriteremoteEP As IPEndPoint = Nothing
 
     ''' <summary>
@@ -110,7 +110,8 @@ Public Class Form1
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim LabelStr As String = ""
         Dim ComboStr As String
-        Dim XX As Integer
+        Dim AreaHeight As Integer
+        Dim AreaWidth As Integer
         Dim I As Integer
         Dim FormWidth As Integer
         Dim FormHeight As Integer
@@ -213,13 +214,13 @@ Public Class Form1
         ComboBox_Timer1Interval.Text = 1
 
         AutoSize = True
-        FormHeight = System.Windows.Forms.Screen.GetWorkingArea(Me).Height
-        FormWidth = System.Windows.Forms.Screen.GetWorkingArea(Me).Width
-        XX = Me.Size.Height
-        I = Me.Size.Width
+        AreaHeight = System.Windows.Forms.Screen.GetWorkingArea(Me).Height
+        AreaWidth = System.Windows.Forms.Screen.GetWorkingArea(Me).Width
+        FormHeight = Me.Size.Height
+        FormWidth = Me.Size.Width
         ' This centres the form in the working area. The / operator gives a Double that is rounded
         ' back to Integer; a 1920-wide area and a 1000-wide form give X = 460.
-        Me.SetDesktopLocation((FormWidth - I) / 2, (FormHeight - XX) / 2)
+        Me.SetDesktopLocation((AreaWidth - FormWidth) / 2, (AreaHeight - FormHeight) / 2)
 
         AddHandler UserTimeoutTime.Elapsed, AddressOf UserTimeoutTime_Elapsed
 
@@ -402,8 +403,8 @@ Public Class Form1
                 Application.DoEvents()
                 MasterJobCount = 0
                 SlaveJobCount = 0
-                IdleTime = Microsoft.VisualBasic.Now
-                oldidltime = 0
+                IdleTime = Now
+                maxidltime = 0
                 Label_maxidletime.Text = "-"
                 Timer1.Interval = 1
                 Timer1.Enabled = True
@@ -743,13 +744,13 @@ Public Class Form1
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
 
         Dim Result As Integer
-        Dim Xtime1, Xtime2 As DateTime
+        Dim tmnow, sttm As DateTime
         Try
             ' Timer1 is switched off for the whole pass. The DoEvents calls below pump messages,
             ' and without this a second Tick could start on top of this one. It is switched back
             ' on only at the bottom, so the Exit Sub paths leave it off.
             Timer1.Enabled = False
-            Xtime2 = Microsoft.VisualBasic.Now
+            sttm = Now
             MasterMonitorFlg = CheckBox1.Checked
             SlaveMonitorFlg = CheckBox2.Checked
             ' The reset happens here rather than in the button handler, so the counters change
@@ -779,7 +780,7 @@ Public Class Form1
             ElseIf Result = 2 Then
 
             Else
-                IdleTime = Microsoft.VisualBasic.Now
+                IdleTime = Now
                 Label_Pro1.ForeColor = Color.Black
                 Label_Pro4.ForeColor = Color.Red
                 Label_Pro3.ForeColor = Color.Black
@@ -842,20 +843,20 @@ Public Class Form1
                 firstconnect = False
                 ' This is the elapsed time in ms since the start of this tick. It covers the
                 ' 1->4->3->2 path, including any send delays.
-                Label5.Text = CStr((Microsoft.VisualBasic.Now.Ticks - Xtime2.Ticks) \ 10000)
+                Label5.Text = CStr((Now.Ticks - sttm.Ticks) \ 10000)
 
             End If
-            Xtime1 = Microsoft.VisualBasic.Now
+            tmnow = Now
             ' Ticks are 100 ns, so \ 10000 gives milliseconds: 25,000,000 ticks is 2500 ms. Idle
             ' time counts from the last master datagram, or from Connect if none has arrived.
-            Dim idltime As Integer = CInt((Xtime1.Ticks - IdleTime.Ticks) \ 10000)
+            Dim idltime As Integer = CInt((tmnow.Ticks - IdleTime.Ticks) \ 10000)
             ' Max idle is tracked only after the first complete round trip. Values of 60000 ms or
             ' more show as "---" in both labels.
             If firstconnect = False Then
-                If idltime > oldidltime Then
-                    oldidltime = idltime
-                    If oldidltime < 60000 Then
-                        Label_maxidletime.Text = oldidltime
+                If idltime > maxidltime Then
+                    maxidltime = idltime
+                    If maxidltime < 60000 Then
+                        Label_maxidletime.Text = maxidltime
                     Else
                         Label_maxidletime.Text = "---"
                     End If
@@ -1042,7 +1043,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
-        oldidltime = 0
+        maxidltime = 0
     End Sub
 
     Private Sub Button_WriteToMaster_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_WriteToMaster.Click
