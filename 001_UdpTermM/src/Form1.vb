@@ -933,17 +933,17 @@ Public Class Form1
         Dim dispstr As String
         Dim rchbyte As Byte
         Dim sval As String
-        Dim vl As Integer
+        Dim msectmout As Integer
         Dim tmnow As Date
 
         Try
 
             If CheckBox_MasterReconnectWait.Checked = True Then
-                vl = 10000
+                msectmout = 10000
                 If IsNumeric(TextBox_ReadTmoutMsec.Text) Then
-                    vl = TextBox_ReadTmoutMsec.Text * 1000
+                    msectmout = TextBox_ReadTmoutMsec.Text * 1000
                 End If
-                tmnow = Now.AddMilliseconds(vl)
+                tmnow = Now.AddMilliseconds(msectmout)
                 While slave_udp.Available = 0
 
                     If Now > tmnow Then
