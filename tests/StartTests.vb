@@ -1,13 +1,13 @@
 Imports Microsoft.VisualBasic.ApplicationServices
 
 ''' <summary>
-''' U6, T6 and M5: each program starts through its own MyApplication, the fields that Form1_Load
+''' Each program starts through its own MyApplication, the fields that Form1_Load
 ''' fills are changed on screen and the window is closed; at the next start they come back.
 ''' </summary>
 Public Class StartTests
 
     <Fact>
-    Public Sub U6_UdpTermMBringsTheFieldsBackAtTheNextStart()
+    Public Sub UdpTermMBringsTheFieldsBackAtTheNextStart()
         ComeBackAtTheNextStart(UdpTermM.My.Application, UdpTermM.My.Settings, Function() New UdpTermM.Form1(),
             {"TextBox_ListenerIp", "TextBox_ListenPort", "TextBox_TelnetPort", "TextBox_SlaveIp", "TextBox_SlavePort",
              "TextBox_ConnectClientTimeout", "TextBox_ConnectSlaveTimeout", "TextBox_ReadTmoutMsec", "CheckBox_Telnet",
@@ -17,7 +17,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub T6_TcpTermMBringsTheFieldsBackAtTheNextStart()
+    Public Sub TcpTermMBringsTheFieldsBackAtTheNextStart()
         ComeBackAtTheNextStart(TcpTermM.My.Application, TcpTermM.My.Settings, Function() New TcpTermM.Form1(),
             {"TextBox_ListenerIp", "TextBox_ListenPort", "TextBox_TelnetPort", "TextBox_SlaveIp", "TextBox_SlavePort",
              "TextBox_ConnectClientTimeout", "TextBox_ConnectSlaveTimeout", "TextBox_ReadTmoutMsec", "CheckBox_Telnet",
@@ -27,7 +27,7 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub M5_UdpMonBringsTheFieldsBackAtTheNextStart()
+    Public Sub UdpMonBringsTheFieldsBackAtTheNextStart()
         ComeBackAtTheNextStart(UdpMon.My.Application, UdpMon.My.Settings, Function() New UdpMon.Form1(),
             {"ComboBox_LocalIpAddress", "TextBox_ListenPort", "TextBox_TelnetPort", "TextBox_SlaveIp", "TextBox_SlavePort",
              "TextBox_ConnectClientTimeout", "TextBox_ConnectSlaveTimeout", "TextBox_ReadTmoutMsec", "CheckBox_Telnet",

@@ -1,4 +1,4 @@
-''' <summary>TcpTermM's jobs T1-T5 and T7, each through Form1 against a TCP listener of the test's.</summary>
+''' <summary>TcpTermM's jobs but the settings (StartTests), each through Form1 against a TCP listener of the test's.</summary>
 Public Class TcpTermMTests
     Implements IDisposable
 
@@ -36,7 +36,7 @@ Public Class TcpTermMTests
     End Function
 
     <Fact>
-    Public Sub T1_ConnectBindsTheOwnPortAndDisconnectClosesTheLink()
+    Public Sub ConnectBindsTheOwnPortAndDisconnectClosesTheLink()
         Dim ownPort As Integer = FreePort()
         f.CheckBox_PortFix.Checked = True
         f.TextBox_FixOwnPort.Text = ownPort
@@ -56,7 +56,7 @@ Public Class TcpTermMTests
     End Sub
 
     <Fact>
-    Public Sub T1_ConnectThatTimesOutComesBackToConnect()
+    Public Sub ConnectThatTimesOutComesBackToConnect()
         ' The listener's backlog is full, so the attempts go unanswered and are retried each second.
         Using silent As New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp), waiting As New TcpClient()
             silent.Bind(New IPEndPoint(IPAddress.Loopback, 0))
@@ -71,7 +71,7 @@ Public Class TcpTermMTests
     End Sub
 
     <Fact>
-    Public Sub T2_WriteAsciiSendsTheTextUpToTheComment()
+    Public Sub WriteAsciiSendsTheTextUpToTheComment()
         Dim link As TcpClient = Connect()
         f.ComboBox_WriteText.Text = "ABC~0D/*x"
         f.Button5.PerformClick()
@@ -81,7 +81,7 @@ Public Class TcpTermMTests
     End Sub
 
     <Fact>
-    Public Sub T3_WriteHexSendsTheTokensAndNothingForABadOneOrADownLink()
+    Public Sub WriteHexSendsTheTokensAndNothingForABadOneOrADownLink()
         Dim link As TcpClient = Connect()
         f.ComboBox_WriteBinary.Text = "41 42/*x"
         f.Button6.PerformClick()
@@ -100,7 +100,7 @@ Public Class TcpTermMTests
     End Sub
 
     <Fact>
-    Public Sub T4_ReceiveShowsWhatTheSlaveSends()
+    Public Sub ReceiveShowsWhatTheSlaveSends()
         Dim link As TcpClient = Connect()
         link.GetStream().Write(Bytes("Hi"), 0, 2)
         Assert.True(PumpUntil(Function() f.RichTextBox2.Text.Contains("000000: Hi")))
@@ -108,7 +108,7 @@ Public Class TcpTermMTests
     End Sub
 
     <Fact>
-    Public Sub T4_ASlaveThatClosesTheLinkIsReconnected()
+    Public Sub ASlaveThatClosesTheLinkIsReconnected()
         f.CheckBox_MpcClient.Checked = True
         f.CheckBox_MasterReconnectWait.Checked = True
         f.TextBox_ReadTmoutMsec.Text = "1"
@@ -123,7 +123,7 @@ Public Class TcpTermMTests
     End Sub
 
     <Fact>
-    Public Sub T5_RepeatSendsEachIntervalOnlyWhileConnected()
+    Public Sub RepeatSendsEachIntervalOnlyWhileConnected()
         f.CheckBox2.Checked = True
         Assert.False(f.CheckBox2.Checked)
 
@@ -140,7 +140,7 @@ Public Class TcpTermMTests
     End Sub
 
     <Fact>
-    Public Sub T7_SmallControls()
+    Public Sub SmallControls()
         Dim link As TcpClient = Connect()
         link.GetStream().Write(Bytes("a"), 0, 1)
         Assert.True(PumpUntil(Function() f.RichTextBox1.Text.Contains("000000: 61")))

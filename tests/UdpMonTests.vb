@@ -1,4 +1,4 @@
-''' <summary>UdpMon's jobs M1-M4 and M6, each through Form1 between a master and a slave socket of the test's.</summary>
+''' <summary>UdpMon's jobs but the settings (StartTests), each through Form1 between a master and a slave socket of the test's.</summary>
 Public Class UdpMonTests
     Implements IDisposable
 
@@ -43,7 +43,7 @@ Public Class UdpMonTests
     End Function
 
     <Fact>
-    Public Sub M1_ConnectOpensBothSidesAndDisconnectClosesThem()
+    Public Sub ConnectOpensBothSidesAndDisconnectClosesThem()
         Dim ownPort As Integer = FreePort()
         f.CheckBox_SlaveComPort.Checked = True
         f.TextBox_SlaveComPort.Text = ownPort
@@ -58,7 +58,7 @@ Public Class UdpMonTests
     End Sub
 
     <Fact>
-    Public Sub M1_AListenPortInUseShowsTheErrorAndStaysDisconnected()
+    Public Sub AListenPortInUseShowsTheErrorAndStaysDisconnected()
         Using taken As New Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp)
             taken.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, False)
             taken.Bind(New IPEndPoint(IPAddress.Loopback, listenPort))
@@ -69,7 +69,7 @@ Public Class UdpMonTests
     End Sub
 
     <Fact>
-    Public Sub M2_RelaysEachRequestOfAMasterOnOnePortAndEachReplyBack()
+    Public Sub RelaysEachRequestOfAMasterOnOnePortAndEachReplyBack()
         Connect()
         Assert.Equal("68 65 6C 6C 6F", Request("hello"))
         Assert.Equal("52 31", Reply("R1"))
@@ -85,7 +85,7 @@ Public Class UdpMonTests
     End Sub
 
     <Fact>
-    Public Sub M2_OptionsShapeTheRelay()
+    Public Sub OptionsShapeTheRelay()
         f.CheckBox_Ascii.Checked = True
         f.CheckBox1.Checked = False
         f.ComboBox_SendToSlaveDelay.Text = "300"
@@ -105,7 +105,7 @@ Public Class UdpMonTests
     End Sub
 
     <Fact>
-    Public Sub M3_WriteHexGoesToTheSlaveAndToTheLastMaster()
+    Public Sub WriteHexGoesToTheSlaveAndToTheLastMaster()
         Connect()
         f.ComboBox_WriteToSlave.Text = "43 44 /*c"
         f.Button_WriteToSlave.PerformClick()
@@ -136,7 +136,7 @@ Public Class UdpMonTests
     End Sub
 
     <Fact>
-    Public Sub M4_DetectListsThisHostsIPv4Addresses()
+    Public Sub DetectListsThisHostsIPv4Addresses()
         Dim expected As New List(Of String)
         For Each address As IPAddress In Dns.GetHostAddresses(Dns.GetHostName())
             If address.AddressFamily = AddressFamily.InterNetwork Then expected.Add(address.ToString)
@@ -147,7 +147,7 @@ Public Class UdpMonTests
     End Sub
 
     <Fact>
-    Public Sub M6_SmallControls()
+    Public Sub SmallControls()
         Connect()
         Request("a")
         Reply("b")

@@ -1,4 +1,4 @@
-''' <summary>UdpTermM's jobs U1-U5 and U7, each through Form1 against a UDP socket of the test's.</summary>
+''' <summary>UdpTermM's jobs but the settings (StartTests), each through Form1 against a UDP socket of the test's.</summary>
 Public Class UdpTermMTests
     Implements IDisposable
 
@@ -29,7 +29,7 @@ Public Class UdpTermMTests
     End Function
 
     <Fact>
-    Public Sub U1_ConnectOpensTheLinkAndDisconnectClosesIt()
+    Public Sub ConnectOpensTheLinkAndDisconnectClosesIt()
         Dim ownPort As Integer = FreePort()
         f.TextBox_SlaveIp.Text = "127.0.0.1:" & PortOf(slave.Client)
         f.TextBox_SlavePort.Text = "1"
@@ -47,7 +47,7 @@ Public Class UdpTermMTests
     End Sub
 
     <Fact>
-    Public Sub U2_SendAsciiTurnsEscapesIntoBytesAndCutsTheComment()
+    Public Sub SendAsciiTurnsEscapesIntoBytesAndCutsTheComment()
         Connect()
         Dim line As String = "A~01~02~03~06~15~1BZ~0D~0A /* note"
         f.ComboBox_WriteText.Text = line
@@ -58,7 +58,7 @@ Public Class UdpTermMTests
     End Sub
 
     <Fact>
-    Public Sub U3_SendHexSendsTheTokensAndNothingForABadOne()
+    Public Sub SendHexSendsTheTokensAndNothingForABadOne()
         Connect()
         f.ComboBox_WriteBinary.Text = "41 42,0D /*c"
         f.Button6.PerformClick()
@@ -72,7 +72,7 @@ Public Class UdpTermMTests
     End Sub
 
     <Fact>
-    Public Sub U4_ReceiveShowsEachDatagramInHexAndAsText()
+    Public Sub ReceiveShowsEachDatagramInHexAndAsText()
         Dim form As IPEndPoint = Connect()
         slave.Send(Bytes("Hi"), 2, form)
         slave.Send(Bytes("Yo"), 2, form)
@@ -83,7 +83,7 @@ Public Class UdpTermMTests
     End Sub
 
     <Fact>
-    Public Sub U4_ReconnectionReopensTheLinkToASilentSlave()
+    Public Sub ReconnectionReopensTheLinkToASilentSlave()
         f.CheckBox_MasterReconnectWait.Checked = True
         f.TextBox_ReadTmoutMsec.Text = "1"
         Connect()
@@ -96,7 +96,7 @@ Public Class UdpTermMTests
     End Sub
 
     <Fact>
-    Public Sub U5_RepeatSendsEachIntervalOnlyWhileConnected()
+    Public Sub RepeatSendsEachIntervalOnlyWhileConnected()
         f.CheckBox2.Checked = True
         Assert.False(f.CheckBox2.Checked)
 
@@ -117,7 +117,7 @@ Public Class UdpTermMTests
     End Sub
 
     <Fact>
-    Public Sub U7_SmallControls()
+    Public Sub SmallControls()
         Dim form As IPEndPoint = Connect()
         slave.Send(Bytes("a"), 1, form)
         Assert.True(PumpUntil(Function() f.RichTextBox1.Text.Contains("000000: 61")))
