@@ -1042,9 +1042,6 @@ Public Class Form1
 
         Dim sttm As Date
         Dim ret As Integer
-        Dim addrs As String
-        Dim prt As Integer
-        Dim wrkstr As String
 
         Try
             Timer1.Enabled = False
@@ -1274,7 +1271,6 @@ Public Class Form1
         Static cnt As Integer = 0
 
         Dim md As Integer
-        Dim strcode As Boolean
 
         md = 0
         Timer2.Enabled = False
