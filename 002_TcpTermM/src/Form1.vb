@@ -943,14 +943,13 @@ CONNECT_NG:
                 wrkstr = r.Replace(wrkstr, " ")
                 wrkstr = wrkstr.Replace(", ", ",").Replace(" ", ",")
                 msgs = wrkstr.Split(New [Char]() {","C})
-                Dim hexdata(msgs.Length - 1) As Byte
+                ReDim wrkdata(msgs.Length - 1)
 
                 For num As Integer = 0 To msgs.Count - 1
                     ' Each token is parsed as hex. A token above FF, an empty token or a non-hex
                     ' one throws, and the Catch returns 0.
-                    hexdata(num) = CByte("&H" + msgs(num).Trim)
+                    wrkdata(num) = CByte("&H" + msgs(num).Trim)
                 Next
-                wrkdata = hexdata
             End If
             If Me.CheckBox1.Checked = True Then
                 Dim cnt As Integer = 0
