@@ -1,8 +1,8 @@
 Imports Microsoft.VisualBasic.ApplicationServices
 
 ''' <summary>
-''' Each program starts through its own MyApplication, the fields that Form1_Load
-''' fills are changed on screen and the window is closed; at the next start they come back.
+''' Each program starts through its own MyApplication, the fields that Form1_Load fills are
+''' changed on screen and the window is closed; at the next start they come back.
 ''' </summary>
 Public Class StartTests
 

@@ -1,4 +1,4 @@
-''' <summary>TcpTermM's jobs but the settings (StartTests), each through Form1 against a TCP listener of the test's.</summary>
+''' <summary>TcpTermM's jobs other than its settings (those are in StartTests), each through Form1 against a TCP listener of the test's.</summary>
 Public Class TcpTermMTests
     Implements IDisposable
 

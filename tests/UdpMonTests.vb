@@ -1,4 +1,4 @@
-''' <summary>UdpMon's jobs but the settings (StartTests), each through Form1 between a master and a slave socket of the test's.</summary>
+''' <summary>UdpMon's jobs other than its settings (those are in StartTests), each through Form1 between a master and a slave socket of the test's.</summary>
 Public Class UdpMonTests
     Implements IDisposable
 

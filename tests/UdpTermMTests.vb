@@ -1,4 +1,4 @@
-''' <summary>UdpTermM's jobs but the settings (StartTests), each through Form1 against a UDP socket of the test's.</summary>
+''' <summary>UdpTermM's jobs other than its settings (those are in StartTests), each through Form1 against a UDP socket of the test's.</summary>
 Public Class UdpTermMTests
     Implements IDisposable
 
